@@ -165,7 +165,7 @@ Public Class clsCrypto
         Private Const CryptDll As String = "coredll.dll"
         Private Const KernelDll As String = "coredll.dll"
 
-        Declare Function CryptAcquireContext Lib "coredll.dll" Alias "CryptAcquireContext" (ByRef phProv As IntPtr, ByVal pszContainer As String, ByVal pszProvider As String, ByVal dwProvType As Integer, ByVal dwFlags As Integer) As Boolean
+        Declare Function CryptAcquireContext Lib "coredll.dll" Alias "CryptAcquireContext" (ByRef phProv As IntPtr, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszContainer As String, ByVal pszProvider As String, ByVal dwProvType As Integer, ByVal dwFlags As Integer) As Boolean
         Declare Function CryptReleaseContext Lib "coredll.dll" Alias "CryptReleaseContext" (ByVal hProv As IntPtr, ByVal dwFlags As Integer) As Boolean
         Declare Function CryptDeriveKey Lib "coredll.dll" Alias "CryptDeriveKey" (ByVal hProv As IntPtr, ByVal Algid As Integer, ByVal hBaseData As IntPtr, ByVal dwFlags As Integer, ByRef phKey As IntPtr) As Boolean
         Declare Function CryptCreateHash Lib "coredll.dll" Alias "CryptCreateHash" (ByVal hProv As IntPtr, ByVal Algid As Integer, ByVal hKey As IntPtr, ByVal dwFlags As Integer, ByRef phHash As IntPtr) As Boolean

@@ -9,7 +9,7 @@ Public Class frmMain
 
     ' Interne Deklarationen
 
-    Private clsUtil As clsUtility
+    Private clsUtil As New clsUtility
     ''' <summary>
     ''' Top-left position of the shown mask, and the margin ResizeMask subtracts twice from each
     ''' client dimension.
@@ -685,6 +685,9 @@ Public Class frmMain
 
         ' Wenn First-Run oder Login sichtbar
         If ctrlVisible Is dtvLogin Or ctrlVisible Is dtvWizard Then
+            ' Application.Exit raises Closing on the desktop; with no mask named there, the close
+            ' goes through instead of being taken as OK.
+            ctrlVisible = Nothing
             Application.Exit()
 
             ' Wenn Password-Change sichtbar

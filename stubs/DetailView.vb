@@ -68,12 +68,12 @@ Namespace Resco.Controls
         Friend Owner As DetailView
         Friend ReadOnly LabelBox As New Label
         Friend ReadOnly Editor As Control
+        Private boolEnabled As Boolean = True
         Public Property Name As String = ""
         Public Property Style As RescoItemStyle
         Public Property ItemBorder As ItemBorder
         Public Property Height As Integer = 16
         Public Property LabelHeight As Integer = 16
-        Public Property Enabled As Boolean = True
         Public Property TextBackColor As Color
 
         Sub New()
@@ -85,6 +85,16 @@ Namespace Resco.Controls
             AddHandler Editor.TextChanged, Sub() If Owner IsNot Nothing Then Owner.OnItemChanged(Me)
             AddHandler Editor.Enter, Sub() If Owner IsNot Nothing Then Owner.OnItemGotFocus(Me)
         End Sub
+
+        Property Enabled() As Boolean
+            Get
+                Return boolEnabled
+            End Get
+            Set(ByVal Value As Boolean)
+                boolEnabled = Value
+                If Owner IsNot Nothing Then Arrange()
+            End Set
+        End Property
 
         Property Label() As String
             Get
@@ -349,6 +359,7 @@ Namespace Resco.Controls
         Sub New()
             MyBase.New(New LinkLabel)
             AddHandler CType(Editor, LinkLabel).LinkClicked, Sub() Owner.OnItemClick(Me)
+            AddHandler Editor.ForeColorChanged, Sub() CType(Editor, LinkLabel).LinkColor = Editor.ForeColor
         End Sub
     End Class
 

@@ -162,7 +162,7 @@ Public Class FormTests
         ClickList(274, 5)
         Assert.True(frm.dtvDeleteCategory.Visible)
         Assert.False(frm.ladvDetails.Enabled)
-        Assert.False(frm.dtvDeleteCategory.Items("dtvcmdDeleteMove").Enabled)
+        Assert.False(FindControl(frm.dtvDeleteCategory, "No, move to...").Enabled)
         ClickLink(CType(FindControl(frm.dtvDeleteCategory, "Yes, delete all."), LinkLabel))
         Assert.False(frm.dtvDeleteCategory.Visible)
         Assert.Equal(0, frm.ladvDetails.DataRows.Count)

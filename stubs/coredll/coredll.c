@@ -4,6 +4,7 @@
  * does (40 bits: 5 digest bytes and 11 zero salt bytes), CBC with a zero IV, PKCS#5 padding.
  * MD5 and RC2 come from OpenSSL's libcrypto.
  */
+#define _GNU_SOURCE
 #include <errno.h>
 #include <fcntl.h>
 #include <stdio.h>

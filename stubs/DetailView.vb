@@ -159,7 +159,7 @@ Namespace Resco.Controls
             End Set
         End Property
 
-        Overridable Property Text() As String
+        Property Text() As String
             Get
                 Return Editor.Text
             End Get
@@ -446,7 +446,7 @@ Namespace Resco.Controls
 
         ReadOnly Property Pages() As Page()
             Get
-                Dim intCount As Integer = Math.Max(1, PageOf(Nothing) + If(Items.Count > 0 AndAlso TypeOf Items(Items.Count - 1) Is ItemPageBreak, 0, 1))
+                Dim intCount As Integer = Math.Max(1, Items.OfType(Of ItemPageBreak)().Count() + If(Items.Count > 0 AndAlso TypeOf Items(Items.Count - 1) Is ItemPageBreak, 0, 1))
                 Return Enumerable.Range(0, intCount).Select(Function(i) New Page(i = intPage)).ToArray()
             End Get
         End Property
@@ -486,8 +486,9 @@ Namespace Resco.Controls
         End Property
 
         Friend Sub FocusItem(ByVal Target As Item)
-            If PageOf(Target) <> intPage Then
-                intPage = PageOf(Target)
+            Dim intTargetPage As Integer = PageOf(Target)
+            If intTargetPage <> intPage Then
+                intPage = intTargetPage
                 Arrange()
             End If
             itmSelected = Target
@@ -524,8 +525,10 @@ Namespace Resco.Controls
         Private Sub Arrange()
             Dim intTop As Integer = pnlItems.AutoScrollPosition.Y
             Dim intWidth As Integer = pnlItems.Width - SystemInformation.VerticalScrollBarWidth
+            Dim intItemPage As Integer = 0
             For Each itm As Item In Items
-                Dim boolShown As Boolean = PageOf(itm) = intPage And Not TypeOf itm Is ItemPageBreak
+                Dim boolShown As Boolean = intItemPage = intPage And Not TypeOf itm Is ItemPageBreak
+                If TypeOf itm Is ItemPageBreak Then intItemPage += 1
                 itm.LabelBox.Visible = boolShown
                 itm.Editor.Visible = boolShown
                 If boolShown Then

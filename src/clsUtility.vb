@@ -96,6 +96,9 @@ Public Class clsUtility
         ia.SetColorKey(TargetColor, TargetColor)                            ' declare image attributes
         Dim rectImage As New Rectangle(0, 0, bmp.Width, bmp.Height)         ' define rectagle size for image
         g.DrawImage(bmp, rectImage, 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, ia)    ' draw the bitmap onto the graphics of the image
+        ia.Dispose()                                                        ' release the drawing objects
+        bgbrush.Dispose()
+        g.Dispose()
         Return bmRet        ' return bmp
 
     End Function

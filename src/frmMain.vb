@@ -871,6 +871,8 @@ Public Class frmMain
                         .Location = pntPanelPark
                     End With
                     ctrlVisiblePrev.BringToFront()
+                    ' A delete dialog that was open when the lock came stays over the list.
+                    If dtvDeleteCategory.Visible Then dtvDeleteCategory.BringToFront()
                     ctrlVisible = ctrlVisiblePrev
                     Me.Menu = mnuPrev
                     MinimizeBox = mbxPrev

@@ -440,6 +440,7 @@ Module modMain
 
     ' To change the Master Password - maybe extern method
     Public Function ChangePassword(ByVal OldPass As String, ByVal NewPass As String) As Boolean
+        Dim dsetDataPrev As DataSet = dsetData
 
         Try
             ' A wrong OldPass shows up as an exception that the Catch below handles. strPassword
@@ -448,7 +449,9 @@ Module modMain
             If Not EncryptDataSet(DataPath, NewPass) Then Return False
             strPassword = NewPass
         Catch ex As Exception
-            ' Error when De/Encrypting -> Password wrong or data corrupt
+            ' Error when De/Encrypting -> Password wrong or data corrupt. DecryptDataSet has already
+            ' replaced dsetData with a partly filled set, so the open vault is put back.
+            dsetData = dsetDataPrev
             Return False
         End Try
         Return True

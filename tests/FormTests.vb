@@ -216,6 +216,14 @@ Public Class FormTests
         Assert.Equal(120000, frm.tmrIdleTiemout.Interval)
         Raise(frm.tmrIdleTiemout, "OnTick", EventArgs.Empty)
         Assert.True(frm.dtvLogin.Visible)
+        frm.dtvLogin.Items("dtvtxtPassword").Text = Password
+        frm.Close()
+        ClickList(290, 5)
+        ClickList(274, 5)
+        frm.mitLock.PerformClick()
+        frm.dtvLogin.Items("dtvtxtPassword").Text = Password
+        frm.Close()
+        Assert.True(frm.Controls.GetChildIndex(frm.dtvDeleteCategory) < frm.Controls.GetChildIndex(frm.ladvDetails))
     End Sub
 
     <Fact>

@@ -96,6 +96,7 @@ Public Class VaultTests
     Public Sub ChangePasswordRewritesTheFileWithTheNewOne()
         CreateAndOpen()
         Assert.False(modMain.ChangePassword("wrong", "new one"))
+        Assert.Equal("Your first category", modMain.GetCategories().Rows(0)("Name"))
         Assert.True(modMain.LogIn(Password))
         Assert.True(modMain.ChangePassword(Password, "new one"))
         Assert.False(modMain.LogIn(Password))

@@ -31,7 +31,7 @@ Public Class clsCrypto
                 Failed("CryptEncrypt")
             End If
 
-            ReDim result(CInt(bufSize - 1))
+            ReDim result(bufSize - 1)
             Buffer.BlockCopy(Data, 0, result, 0, Data.Length)
             res = Data.Length
             bufSize = result.Length
@@ -82,7 +82,7 @@ Public Class clsCrypto
             If (False = WinApi.CryptDecrypt(hKey, IntPtr.Zero, True, 0, resultWithPadding, res)) Then
                 Failed("CryptDecrypt")
             End If
-            ReDim result(CInt(res - 1))
+            ReDim result(res - 1)
             Buffer.BlockCopy(resultWithPadding, 0, result, 0, res)
         Finally
             If (False = hKey.Equals(IntPtr.Zero)) Then
@@ -141,10 +141,10 @@ Public Class clsCrypto
         Public Sub New()
         End Sub
 
-        Public Shared ReadOnly CALG_MD5 As Integer = (3 Or &H8000)
-        Public Shared ReadOnly CALG_DES As Integer = (1 Or &H6000 Or &H600)
-        Public Shared ReadOnly CALG_RC2 As Integer = (2 Or &H6000 Or &H600)
-        Public Shared ReadOnly CALG_RC4 As Integer = (1 Or &H6000 Or &H800)
+        Public Shared ReadOnly CALG_MD5 As Integer = (ALG_CLASS_HASH Or ALG_TYPE_ANY Or ALG_SID_MD5)
+        Public Shared ReadOnly CALG_DES As Integer = (ALG_CLASS_DATA_ENCRYPT Or ALG_TYPE_BLOCK Or ALG_SID_DES)
+        Public Shared ReadOnly CALG_RC2 As Integer = (ALG_CLASS_DATA_ENCRYPT Or ALG_TYPE_BLOCK Or ALG_SID_RC2)
+        Public Shared ReadOnly CALG_RC4 As Integer = (ALG_CLASS_DATA_ENCRYPT Or ALG_TYPE_STREAM Or ALG_SID_RC4)
 
         Private Const ALG_CLASS_HASH As Integer = (4 << 13)
         Private Const ALG_TYPE_ANY As Integer = (0)

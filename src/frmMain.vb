@@ -613,13 +613,13 @@ Public Class frmMain
 
     Private Sub mitInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mitInfo.Click
 
-        Dim vrsnion As Version
+        Dim vrsVersion As Version
 
         MinimizeBox = False
 
         pbxLogoInfo.Image = clsUtil.FakeTransparency(pbxLogoInfo.Image, Me.BackColor)
-        vrsnion = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
-        lblVersionInfo.Text = "v" & vrsnion.ToString & " EN"
+        vrsVersion = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
+        lblVersionInfo.Text = "v" & vrsVersion.ToString & " EN"
         ctrlVisiblePrev = ctrlVisible
         SwitchToMask(pnlInfo)
         sipMain.Enabled = False
@@ -1334,7 +1334,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub MaskDeleteCatShow(ByVal CatID As String)
 
-        Dim dtvView As DataView
+        Dim dview As DataView
 
         sipMain.Enabled = False
         ' Alle ausser die Mask deaktivieren
@@ -1345,8 +1345,8 @@ Public Class frmMain
         strDeleteCatID = CatID
 
         ' dtvcbxDeleteCat auffüllen
-        dtvView = New DataView
-        With dtvView
+        dview = New DataView
+        With dview
             .Table = GetCategories()
             ' The ID goes in single quotes inside the filter expression.
             .RowFilter = "Not ID = '" & CatID & "'"
@@ -1357,11 +1357,11 @@ Public Class frmMain
             .Clear()
             .DisplayMember = "Name"
             .ValueMember = "ID"
-            .DataSource = dtvView
+            .DataSource = dview
             .SelectedIndex = 0
         End With
 
-        If dtvView.Count = 0 Then
+        If dview.Count = 0 Then
             dtvDeleteCategory.Items("dtvcmdDeleteMove").TextForeColor = Color.LightGray
             dtvDeleteCategory.Items("dtvcmdDeleteMove").Enabled = False
             dtvDeleteCategory.Items("dtvcbxDeleteCat").Enabled = False

@@ -253,27 +253,27 @@ Module modMain
     End Function
 
     Public Function DeleteCategory(ByVal ID As String, ByVal Move As Boolean, Optional ByVal MoveTo As String = "") As Boolean
-        Dim strarrDataRows() As DataRow, strarrCategoryRows() As DataRow
+        Dim drowarrDataRows() As DataRow, drowarrCategoryRows() As DataRow
         Dim intCounter, intMaximum As Integer
         ' Moving with no target is refused before anything changes.
         If Move And MoveTo = "" Then Return False
-        strarrCategoryRows = dsetData.Tables(1).Select("ID = '" & ID & "'")
-        strarrDataRows = dsetData.Tables(0).Select("Category = '" & ID & "'")
+        drowarrCategoryRows = dsetData.Tables(1).Select("ID = '" & ID & "'")
+        drowarrDataRows = dsetData.Tables(0).Select("Category = '" & ID & "'")
         ' The placeholder category is never deleted, and its entries are left untouched.
-        If strarrCategoryRows(0).Item(3) = "0" Then Return False
+        If drowarrCategoryRows(0).Item(3) = "0" Then Return False
         If Move = True Then     ' Move to the specified category
-            intMaximum = strarrDataRows.Length - 1
+            intMaximum = drowarrDataRows.Length - 1
             For intCounter = 0 To intMaximum
-                strarrDataRows(intCounter).Item(1) = MoveTo
+                drowarrDataRows(intCounter).Item(1) = MoveTo
             Next
         Else                    ' Delete all data rows
-            intMaximum = strarrDataRows.Length - 1
+            intMaximum = drowarrDataRows.Length - 1
             For intCounter = 0 To intMaximum
-                strarrDataRows(intCounter).Delete()
+                drowarrDataRows(intCounter).Delete()
             Next
         End If
         ' The category row is removed only after its entries have been moved or deleted.
-        strarrCategoryRows(0).Delete()
+        drowarrCategoryRows(0).Delete()
         dsetData.AcceptChanges()
         If EncryptDataSet(DataPath, strPassword) Then Return True Else Return False
     End Function
